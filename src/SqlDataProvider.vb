@@ -146,7 +146,7 @@ Public Class SqlDataProvider
     ''' third. That is the reverse of ExecuteSQL and GetSQLDefault, so positional callers must
     ''' not carry the argument order over from those methods.
     ''' </summary>
-    Public Overrides Function GetSQLOptions(ByVal strSQL As String, Optional ByVal strDBType As String = "", Optional ByVal strAltDBConnection As String = "SQL") As System.Data.IDataReader
+    Public Overrides Function GetSQLOptions(ByVal strSQL As String, Optional ByVal strDBType As String = "SQL", Optional ByVal strAltDBConnection As String = "") As System.Data.IDataReader
         If strDBType = "" Or strDBType = "SQL" Then
             ' An empty connection string falls back to the portal's own connection. Any other
             ' value is used as a full connection string.

@@ -1,0 +1,123 @@
+-- The module's install script (MariaDB). DNN's installer replaces {databaseOwner} and
+-- {objectQualifier}. Procedure parameters follow the order of the provider's calls and carry a
+-- p_ prefix so that they never shadow a column.
+
+-- Questions: a module's form fields. A question with Inactive set lies in the recycle bin.
+CREATE TABLE {databaseOwner}{objectQualifier}DynamicForms_Question (
+  DynamicQuestionID CHAR(36), PortalID INT, ModuleID INT, Question TEXT, HelpText TEXT,
+  QuestionType TEXT, IsRequired INT, DNNField INT, UserViewable INT, OptionType TEXT,
+  OptionType2 TEXT, SortOrder INT, Inactive INT, ExampleText TEXT, RequiredFieldText TEXT,
+  DefaultValue TEXT, ShortFieldName TEXT, MaxLength INT, UseSQL INT, SQLText TEXT,
+  JavaValidation TEXT, IsReadOnly INT, IsHidden INT, TextboxLength INT, PullInQuery INT,
+  PushToQuery INT, PullInSession INT, PushToSession INT, QuestionHeader TEXT, QuestionFooter TEXT,
+  UseRegularExpression INT, RegularExpression TEXT, RegularExpressionText TEXT,
+  RegularExpressionError TEXT, HiddenUntilEvent INT, RequiredFieldError TEXT,
+  CompareValidatorQuestionID CHAR(36), CompareValidatorText TEXT, CompareValidatorError TEXT,
+  IsSameLine INT, LabelClass TEXT, FieldClass TEXT, FieldLabelSameLine INT, HideFieldLabel INT,
+  ColSpan INT, RowSpan INT, ShowHelpAsPopUpText INT, PopUpTextWidth TEXT, PullInCookie INT,
+  PushToCookie INT, HideFromResults INT, NoSave INT, HideOrShow INT, EncryptDecryptData INT,
+  MaskedEdit TEXT, OptionType3 TEXT, EnableSQLValidation INT, SQLValidation TEXT,
+  SQLValidationError TEXT, IsSameCell INT, RoleGroupID INT, OptionType4 TEXT, OptionType5 TEXT,
+  PRIMARY KEY (DynamicQuestionID)
+);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_AddDynamicQuestion(
+  p_DynamicQuestionID CHAR(36), p_PortalID INT, p_ModuleID INT, p_Question TEXT, p_HelpText TEXT,
+  p_QuestionType TEXT, p_IsRequired INT, p_DNNField INT, p_UserViewable INT, p_OptionType TEXT,
+  p_OptionType2 TEXT, p_SortOrder INT, p_ExampleText TEXT, p_RequiredFieldText TEXT,
+  p_DefaultValue TEXT, p_ShortFieldName TEXT, p_MaxLength INT, p_UseSQL INT, p_SQLText TEXT,
+  p_JavaValidation TEXT, p_IsReadOnly INT, p_IsHidden INT, p_TextboxLength INT, p_PullInQuery INT,
+  p_PushToQuery INT, p_PullInSession INT, p_PushToSession INT, p_QuestionHeader TEXT,
+  p_QuestionFooter TEXT, p_UseRegularExpression INT, p_RegularExpression TEXT,
+  p_RegularExpressionText TEXT, p_RegularExpressionError TEXT, p_HiddenUntilEvent INT,
+  p_RequiredFieldError TEXT, p_CompareValidatorQuestionID CHAR(36), p_CompareValidatorText TEXT,
+  p_CompareValidatorError TEXT, p_IsSameLine INT, p_LabelClass TEXT, p_FieldClass TEXT,
+  p_FieldLabelSameLine INT, p_HideFieldLabel INT, p_ColSpan INT, p_RowSpan INT,
+  p_ShowHelpAsPopUpText INT, p_PopUpTextWidth TEXT, p_PullInCookie INT, p_PushToCookie INT,
+  p_HideFromResults INT, p_NoSave INT, p_HideOrShow INT, p_EncryptDecryptData INT,
+  p_MaskedEdit TEXT, p_OptionType3 TEXT, p_EnableSQLValidation INT, p_SQLValidation TEXT,
+  p_SQLValidationError TEXT, p_IsSameCell INT, p_RoleGroupID INT, p_OptionType4 TEXT,
+  p_OptionType5 TEXT)
+INSERT INTO {databaseOwner}{objectQualifier}DynamicForms_Question VALUES (
+  p_DynamicQuestionID, p_PortalID, p_ModuleID, p_Question, p_HelpText, p_QuestionType,
+  p_IsRequired, p_DNNField, p_UserViewable, p_OptionType, p_OptionType2, p_SortOrder, 0,
+  p_ExampleText, p_RequiredFieldText, p_DefaultValue, p_ShortFieldName, p_MaxLength, p_UseSQL,
+  p_SQLText, p_JavaValidation, p_IsReadOnly, p_IsHidden, p_TextboxLength, p_PullInQuery,
+  p_PushToQuery, p_PullInSession, p_PushToSession, p_QuestionHeader, p_QuestionFooter,
+  p_UseRegularExpression, p_RegularExpression, p_RegularExpressionText, p_RegularExpressionError,
+  p_HiddenUntilEvent, p_RequiredFieldError, p_CompareValidatorQuestionID, p_CompareValidatorText,
+  p_CompareValidatorError, p_IsSameLine, p_LabelClass, p_FieldClass, p_FieldLabelSameLine,
+  p_HideFieldLabel, p_ColSpan, p_RowSpan, p_ShowHelpAsPopUpText, p_PopUpTextWidth, p_PullInCookie,
+  p_PushToCookie, p_HideFromResults, p_NoSave, p_HideOrShow, p_EncryptDecryptData, p_MaskedEdit,
+  p_OptionType3, p_EnableSQLValidation, p_SQLValidation, p_SQLValidationError, p_IsSameCell,
+  p_RoleGroupID, p_OptionType4, p_OptionType5);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_UpdateDynamicquestion(
+  p_DynamicQuestionID CHAR(36), p_PortalID INT, p_ModuleID INT, p_Question TEXT, p_HelpText TEXT,
+  p_QuestionType TEXT, p_IsRequired INT, p_DNNField INT, p_UserViewable INT, p_OptionType TEXT,
+  p_OptionType2 TEXT, p_SortOrder INT, p_Inactive INT, p_ExampleText TEXT,
+  p_RequiredFieldText TEXT, p_DefaultValue TEXT, p_ShortFieldName TEXT, p_MaxLength INT,
+  p_UseSQL INT, p_SQLText TEXT, p_JavaValidation TEXT, p_IsReadOnly INT, p_IsHidden INT,
+  p_TextboxLength INT, p_PullInQuery INT, p_PushToQuery INT, p_PullInSession INT,
+  p_PushToSession INT, p_QuestionHeader TEXT, p_QuestionFooter TEXT, p_UseRegularExpression INT,
+  p_RegularExpression TEXT, p_RegularExpressionText TEXT, p_RegularExpressionError TEXT,
+  p_HiddenUntilEvent INT, p_RequiredFieldError TEXT, p_CompareValidatorQuestionID CHAR(36),
+  p_CompareValidatorText TEXT, p_CompareValidatorError TEXT, p_IsSameLine INT, p_LabelClass TEXT,
+  p_FieldClass TEXT, p_FieldLabelSameLine INT, p_HideFieldLabel INT, p_ColSpan INT, p_RowSpan INT,
+  p_ShowHelpAsPopUpText INT, p_PopUpTextWidth TEXT, p_PullInCookie INT, p_PushToCookie INT,
+  p_HideFromResults INT, p_NoSave INT, p_HideOrShow INT, p_EncryptDecryptData INT,
+  p_MaskedEdit TEXT, p_OptionType3 TEXT, p_EnableSQLValidation INT, p_SQLValidation TEXT,
+  p_SQLValidationError TEXT, p_IsSameCell INT, p_RoleGroupID INT, p_OptionType4 TEXT,
+  p_OptionType5 TEXT)
+UPDATE {databaseOwner}{objectQualifier}DynamicForms_Question SET
+  PortalID = p_PortalID, ModuleID = p_ModuleID, Question = p_Question, HelpText = p_HelpText,
+  QuestionType = p_QuestionType, IsRequired = p_IsRequired, DNNField = p_DNNField,
+  UserViewable = p_UserViewable, OptionType = p_OptionType, OptionType2 = p_OptionType2,
+  SortOrder = p_SortOrder, Inactive = p_Inactive, ExampleText = p_ExampleText,
+  RequiredFieldText = p_RequiredFieldText, DefaultValue = p_DefaultValue,
+  ShortFieldName = p_ShortFieldName, MaxLength = p_MaxLength, UseSQL = p_UseSQL,
+  SQLText = p_SQLText, JavaValidation = p_JavaValidation, IsReadOnly = p_IsReadOnly,
+  IsHidden = p_IsHidden, TextboxLength = p_TextboxLength, PullInQuery = p_PullInQuery,
+  PushToQuery = p_PushToQuery, PullInSession = p_PullInSession, PushToSession = p_PushToSession,
+  QuestionHeader = p_QuestionHeader, QuestionFooter = p_QuestionFooter,
+  UseRegularExpression = p_UseRegularExpression, RegularExpression = p_RegularExpression,
+  RegularExpressionText = p_RegularExpressionText,
+  RegularExpressionError = p_RegularExpressionError, HiddenUntilEvent = p_HiddenUntilEvent,
+  RequiredFieldError = p_RequiredFieldError,
+  CompareValidatorQuestionID = p_CompareValidatorQuestionID,
+  CompareValidatorText = p_CompareValidatorText, CompareValidatorError = p_CompareValidatorError,
+  IsSameLine = p_IsSameLine, LabelClass = p_LabelClass, FieldClass = p_FieldClass,
+  FieldLabelSameLine = p_FieldLabelSameLine, HideFieldLabel = p_HideFieldLabel,
+  ColSpan = p_ColSpan, RowSpan = p_RowSpan, ShowHelpAsPopUpText = p_ShowHelpAsPopUpText,
+  PopUpTextWidth = p_PopUpTextWidth, PullInCookie = p_PullInCookie, PushToCookie = p_PushToCookie,
+  HideFromResults = p_HideFromResults, NoSave = p_NoSave, HideOrShow = p_HideOrShow,
+  EncryptDecryptData = p_EncryptDecryptData, MaskedEdit = p_MaskedEdit,
+  OptionType3 = p_OptionType3, EnableSQLValidation = p_EnableSQLValidation,
+  SQLValidation = p_SQLValidation, SQLValidationError = p_SQLValidationError,
+  IsSameCell = p_IsSameCell, RoleGroupID = p_RoleGroupID, OptionType4 = p_OptionType4,
+  OptionType5 = p_OptionType5
+WHERE DynamicQuestionID = p_DynamicQuestionID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicQuestion(p_DynamicQuestionID CHAR(36))
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_Question WHERE DynamicQuestionID = p_DynamicQuestionID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicQuestionFromShortFieldName(p_ShortFieldName TEXT, p_ModuleID INT)
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_Question WHERE ShortFieldName = p_ShortFieldName AND ModuleID = p_ModuleID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicQuestionsByModuleID(p_ModuleID INT)
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_Question WHERE ModuleID = p_ModuleID AND Inactive = 0 ORDER BY SortOrder;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicQuestionsByModuleIDForPanel(p_ModuleID INT, p_StartSortOrder INT, p_EndSortOrder INT)
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_Question WHERE ModuleID = p_ModuleID AND Inactive = 0
+  AND SortOrder BETWEEN p_StartSortOrder AND p_EndSortOrder ORDER BY SortOrder;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicQuestionsByModuleIDAndQuestionType(p_ModuleID INT, p_QuestionType TEXT)
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_Question WHERE ModuleID = p_ModuleID AND Inactive = 0
+  AND QuestionType = p_QuestionType ORDER BY SortOrder;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicQuestionsWithClientValidation(p_ModuleID INT)
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_Question WHERE ModuleID = p_ModuleID AND Inactive = 0
+  AND JavaValidation <> '' ORDER BY SortOrder;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetMaxSortOrder(p_ModuleID INT)
+SELECT IFNULL(MAX(SortOrder), 0) FROM {databaseOwner}{objectQualifier}DynamicForms_Question WHERE ModuleID = p_ModuleID;
