@@ -121,3 +121,82 @@ SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_Question WHERE Module
 
 CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetMaxSortOrder(p_ModuleID INT)
 SELECT IFNULL(MAX(SortOrder), 0) FROM {databaseOwner}{objectQualifier}DynamicForms_Question WHERE ModuleID = p_ModuleID;
+
+-- Question options: the choices of a list, radio or check-box question.
+CREATE TABLE {databaseOwner}{objectQualifier}DynamicForms_QuestionOption (
+  QuestionOptionID CHAR(36), QuestionID CHAR(36), QuestionOption TEXT, QuestionOptionValue TEXT,
+  SortOrder INT, Inactive INT, IsGridColumn INT, IsSelectedColumn INT, FieldType TEXT, ListName TEXT,
+  PRIMARY KEY (QuestionOptionID)
+);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_AddDynamicQuestionOption(
+  p_QuestionID CHAR(36), p_QuestionOption TEXT, p_QuestionOptionValue TEXT, p_SortOrder INT,
+  p_IsGridColumn INT, p_IsSelectedColumn INT, p_FieldType TEXT, p_ListName TEXT)
+INSERT INTO {databaseOwner}{objectQualifier}DynamicForms_QuestionOption VALUES (UUID(), p_QuestionID,
+  p_QuestionOption, p_QuestionOptionValue, p_SortOrder, 0, p_IsGridColumn, p_IsSelectedColumn, p_FieldType, p_ListName);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_UpdateDynamicQuestionOption(
+  p_QuestionOptionID CHAR(36), p_QuestionID CHAR(36), p_QuestionOption TEXT, p_QuestionOptionValue TEXT,
+  p_SortOrder INT, p_Inactive INT, p_IsGridColumn INT, p_IsSelectedColumn INT, p_FieldType TEXT, p_ListName TEXT)
+UPDATE {databaseOwner}{objectQualifier}DynamicForms_QuestionOption SET QuestionID = p_QuestionID,
+  QuestionOption = p_QuestionOption, QuestionOptionValue = p_QuestionOptionValue, SortOrder = p_SortOrder,
+  Inactive = p_Inactive, IsGridColumn = p_IsGridColumn, IsSelectedColumn = p_IsSelectedColumn,
+  FieldType = p_FieldType, ListName = p_ListName
+WHERE QuestionOptionID = p_QuestionOptionID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicQuestionOption(p_QuestionOptionID CHAR(36))
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_QuestionOption WHERE QuestionOptionID = p_QuestionOptionID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicQuestionOptionsByQuestionID(p_QuestionID CHAR(36))
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_QuestionOption
+WHERE QuestionID = p_QuestionID AND Inactive = 0 ORDER BY SortOrder;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicQuestionOptionsForGridColumnsByQuestionID(p_QuestionID CHAR(36))
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_QuestionOption
+WHERE QuestionID = p_QuestionID AND Inactive = 0 AND IsGridColumn = 1 ORDER BY SortOrder;
+
+-- Roles from which a question is hidden.
+CREATE TABLE {databaseOwner}{objectQualifier}DynamicForms_QuestionHiddenRole (
+  DynamicQuestionRoleID CHAR(36), DynamicQuestionID CHAR(36), RoleName TEXT, RoleID INT, InActive INT,
+  PRIMARY KEY (DynamicQuestionRoleID)
+);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_AddDynamicQuestionHiddeneRole(
+  p_DynamicQuestionID CHAR(36), p_RoleName TEXT, p_RoleID INT, p_InActive INT)
+INSERT INTO {databaseOwner}{objectQualifier}DynamicForms_QuestionHiddenRole
+VALUES (UUID(), p_DynamicQuestionID, p_RoleName, p_RoleID, p_InActive);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_UpdateDynamicQuestionHiddenRole(
+  p_DynamicQuestionRoleID CHAR(36), p_DynamicQuestionID CHAR(36), p_RoleName TEXT, p_RoleID INT, p_InActive INT)
+UPDATE {databaseOwner}{objectQualifier}DynamicForms_QuestionHiddenRole SET DynamicQuestionID = p_DynamicQuestionID,
+  RoleName = p_RoleName, RoleID = p_RoleID, InActive = p_InActive
+WHERE DynamicQuestionRoleID = p_DynamicQuestionRoleID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicQuestionHiddenRole(p_DynamicQuestionID CHAR(36), p_RoleID INT)
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_QuestionHiddenRole
+WHERE DynamicQuestionID = p_DynamicQuestionID AND RoleID = p_RoleID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicHiddenRolesForQuestions(p_DynamicQuestionID CHAR(36))
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_QuestionHiddenRole
+WHERE DynamicQuestionID = p_DynamicQuestionID AND InActive = 0;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicHiddenRolesForQuestionsByModuleID(p_ModuleID INT)
+SELECT r.* FROM {databaseOwner}{objectQualifier}DynamicForms_QuestionHiddenRole r
+JOIN {databaseOwner}{objectQualifier}DynamicForms_Question q ON q.DynamicQuestionID = r.DynamicQuestionID
+WHERE q.ModuleID = p_ModuleID AND r.InActive = 0;
+
+-- Wizard fields: the preset fields offered when a form is built. No call adds any.
+CREATE TABLE {databaseOwner}{objectQualifier}DynamicForms_WizardField (
+  DynamicWizardID CHAR(36), Question TEXT, QuestionType TEXT, ShortFieldName TEXT,
+  PRIMARY KEY (DynamicWizardID)
+);
+
+INSERT INTO {databaseOwner}{objectQualifier}DynamicForms_WizardField VALUES
+  (UUID(), 'First Name', 'TextBox', 'FirstName'), (UUID(), 'Last Name', 'TextBox', 'LastName'),
+  (UUID(), 'E-mail Address', 'TextBox', 'Email'), (UUID(), 'Comments', 'TextArea', 'Comments');
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetWizardField(p_DynamicWizardID CHAR(36))
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_WizardField WHERE DynamicWizardID = p_DynamicWizardID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetWizardFields()
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_WizardField ORDER BY Question;

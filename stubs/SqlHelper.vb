@@ -36,7 +36,11 @@ Namespace Microsoft.ApplicationBlocks.Data
         End Function
 
         ' CALL spName(@p0, @p1, ...), each value bound to its parameter by position; Nothing goes as NULL.
+        ' MariaDB holds names of 64 characters at most where SQL Server holds 128, so a longer name
+        ' is cut to 64 characters, here and by db.sh alike.
         Private Shared Function ProcedureCommand(ByVal connection As MySqlConnection, ByVal spName As String, ByVal parameterValues() As Object) As MySqlCommand
+            Dim nameStart As Integer = spName.LastIndexOf("."c) + 1
+            If spName.Length - nameStart > 64 Then spName = spName.Substring(0, nameStart + 64)
             Dim command As New MySqlCommand() With {.Connection = connection}
             For i As Integer = 0 To parameterValues.Length - 1
                 command.Parameters.AddWithValue("@p" & i, If(parameterValues(i), DBNull.Value))
