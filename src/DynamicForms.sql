@@ -200,3 +200,110 @@ SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_WizardField WHERE Dyn
 
 CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetWizardFields()
 SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_WizardField ORDER BY Question;
+
+-- Responses: one answer to one question within one submission (UniqueResponseID).
+CREATE TABLE {databaseOwner}{objectQualifier}DynamicForms_Response (
+  DynamicResponseID CHAR(36), QuestionID CHAR(36), Response TEXT, ResponseText TEXT, UserID INT,
+  UniqueResponseID CHAR(36), SaveForLater INT, ResponseDateTime DATETIME,
+  PRIMARY KEY (DynamicResponseID)
+);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_AddDynamicResponse(p_QuestionID CHAR(36), p_Response TEXT,
+  p_ResponseText TEXT, p_UserID INT, p_UniqueResponseID CHAR(36), p_SaveForLater INT)
+INSERT INTO {databaseOwner}{objectQualifier}DynamicForms_Response VALUES (UUID(), p_QuestionID, p_Response,
+  p_ResponseText, p_UserID, p_UniqueResponseID, p_SaveForLater, NOW());
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_UpdateDynamicResponse(p_DynamicResponseID CHAR(36),
+  p_QuestionID CHAR(36), p_Response TEXT, p_ResponseText TEXT, p_UserID INT, p_UniqueResponseID CHAR(36), p_SaveForLater INT)
+UPDATE {databaseOwner}{objectQualifier}DynamicForms_Response SET QuestionID = p_QuestionID, Response = p_Response,
+  ResponseText = p_ResponseText, UserID = p_UserID, UniqueResponseID = p_UniqueResponseID,
+  SaveForLater = p_SaveForLater, ResponseDateTime = NOW()
+WHERE DynamicResponseID = p_DynamicResponseID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_DeleteCheckBoxResponseByUserID(p_UserID INT)
+DELETE r FROM {databaseOwner}{objectQualifier}DynamicForms_Response r
+JOIN {databaseOwner}{objectQualifier}DynamicForms_Question q ON q.DynamicQuestionID = r.QuestionID
+WHERE r.UserID = p_UserID AND q.QuestionType = 'CheckBox';
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicResponseByModuleID(p_ModuleID INT, p_SaveForLater INT)
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_Response r
+JOIN {databaseOwner}{objectQualifier}DynamicForms_Question q ON q.DynamicQuestionID = r.QuestionID
+WHERE q.ModuleID = p_ModuleID AND r.SaveForLater = p_SaveForLater ORDER BY r.UniqueResponseID, q.SortOrder;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicResponseByModuleIDWSearch(p_ModuleID INT,
+  p_Search TEXT, p_DynamicQuestionID CHAR(36), p_SaveForLater INT)
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_Response r
+JOIN {databaseOwner}{objectQualifier}DynamicForms_Question q ON q.DynamicQuestionID = r.QuestionID
+WHERE q.ModuleID = p_ModuleID AND r.SaveForLater = p_SaveForLater AND r.UniqueResponseID IN (
+  SELECT UniqueResponseID FROM {databaseOwner}{objectQualifier}DynamicForms_Response
+  WHERE QuestionID = p_DynamicQuestionID AND Response LIKE CONCAT('%', p_Search, '%'))
+ORDER BY r.UniqueResponseID, q.SortOrder;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicQuestionResponsesByUniqueResponseID(p_UniqueResponseID CHAR(36))
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_Response r
+JOIN {databaseOwner}{objectQualifier}DynamicForms_Question q ON q.DynamicQuestionID = r.QuestionID
+WHERE r.UniqueResponseID = p_UniqueResponseID ORDER BY q.SortOrder;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicQuestionResponsesUniqueIDAndSummaryField(
+  p_UniqueResponseID CHAR(36), p_QuestionID CHAR(36))
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_Response
+WHERE UniqueResponseID = p_UniqueResponseID AND QuestionID = p_QuestionID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicResponseByResponseID(p_DynamicResponseID CHAR(36))
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_Response WHERE DynamicResponseID = p_DynamicResponseID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_DeleteDynamicQuestionResponsesByUniqueResponseID(p_UniqueResponseID CHAR(36))
+DELETE FROM {databaseOwner}{objectQualifier}DynamicForms_Response WHERE UniqueResponseID = p_UniqueResponseID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicResponseByUserID(p_QuestionID CHAR(36), p_UserID INT)
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_Response WHERE QuestionID = p_QuestionID AND UserID = p_UserID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_PurgeFormResponses(p_ModuleID INT)
+DELETE r FROM {databaseOwner}{objectQualifier}DynamicForms_Response r
+JOIN {databaseOwner}{objectQualifier}DynamicForms_Question q ON q.DynamicQuestionID = r.QuestionID
+WHERE q.ModuleID = p_ModuleID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_LimitQuestionByParamID(p_DynamicQuestionID CHAR(36), p_Param1 CHAR(36))
+SELECT COUNT(*) FROM {databaseOwner}{objectQualifier}DynamicForms_Response
+WHERE QuestionID = p_DynamicQuestionID AND Response = p_Param1;
+
+-- Blacklisted responses: answers a module refuses.
+CREATE TABLE {databaseOwner}{objectQualifier}DynamicForms_BlackList (
+  DynamicBlackListID CHAR(36), BlackListResponse TEXT, ModuleID INT, InActive INT,
+  PRIMARY KEY (DynamicBlackListID)
+);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetBlackListedResponsesByModule(p_ModuleID INT)
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_BlackList WHERE ModuleID = p_ModuleID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetBlackListedResponseByID(p_DynamicBlackListID CHAR(36))
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_BlackList WHERE DynamicBlackListID = p_DynamicBlackListID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetBlackListedResponse(p_ModuleID INT, p_Response TEXT)
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_BlackList
+WHERE ModuleID = p_ModuleID AND BlackListResponse = p_Response AND InActive = 0;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_AddBlackListResponse(p_BlackListResponse TEXT, p_ModuleID INT)
+INSERT INTO {databaseOwner}{objectQualifier}DynamicForms_BlackList VALUES (UUID(), p_BlackListResponse, p_ModuleID, 0);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_UpdateBlackListResponse(p_DynamicBlackListID CHAR(36),
+  p_BlackListResponse TEXT, p_ModuleID INT, p_InActive INT)
+UPDATE {databaseOwner}{objectQualifier}DynamicForms_BlackList
+SET BlackListResponse = p_BlackListResponse, ModuleID = p_ModuleID, InActive = p_InActive
+WHERE DynamicBlackListID = p_DynamicBlackListID;
+
+-- The results template: one per module.
+CREATE TABLE {databaseOwner}{objectQualifier}DynamicForms_ResultsTemplate (
+  Template TEXT, ModuleID INT, PortalID INT,
+  PRIMARY KEY (ModuleID)
+);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicResultsTemplateInfo(p_ModuleID INT)
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_ResultsTemplate WHERE ModuleID = p_ModuleID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_AddDynamicResultsTemplateInfo(p_Template TEXT, p_ModuleID INT, p_PortalID INT)
+INSERT INTO {databaseOwner}{objectQualifier}DynamicForms_ResultsTemplate VALUES (p_Template, p_ModuleID, p_PortalID);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_UpdateDynamicResultsTemplateInfo(p_Template TEXT, p_ModuleID INT, p_PortalID INT)
+UPDATE {databaseOwner}{objectQualifier}DynamicForms_ResultsTemplate SET Template = p_Template, PortalID = p_PortalID
+WHERE ModuleID = p_ModuleID;
