@@ -307,3 +307,188 @@ INSERT INTO {databaseOwner}{objectQualifier}DynamicForms_ResultsTemplate VALUES 
 CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_UpdateDynamicResultsTemplateInfo(p_Template TEXT, p_ModuleID INT, p_PortalID INT)
 UPDATE {databaseOwner}{objectQualifier}DynamicForms_ResultsTemplate SET Template = p_Template, PortalID = p_PortalID
 WHERE ModuleID = p_ModuleID;
+
+-- Form events: what a form does on submit (e-mail, redirect, role, SQL, PDF and so on).
+CREATE TABLE {databaseOwner}{objectQualifier}DynamicForms_Event (
+  DynamicEventID CHAR(36), EventName TEXT, EventType TEXT, DynamicQuestionID CHAR(36),
+  DynamicResponse TEXT, DNNRole INT, DynamicRedirection TEXT, DynamicSQL TEXT,
+  DynamicEmailMessage TEXT, DynamicEmailFrom TEXT, DynamicEmailTo TEXT, DynamicEmailSubject TEXT,
+  ModuleID INT, PortalID INT, InActive INT, FireEventParameter INT, DynamicEmailCC TEXT,
+  DynamicEmailBCC TEXT, DynamicEmailPriority TEXT, FileAttachment TEXT, SortOrder INT,
+  DynamicEmailFromName TEXT, DynamicEmailEncoding TEXT, DynamicSQLConnection TEXT,
+  RoleEventType INT, RoleSetExpiryDate TEXT, PDFHeader TEXT, PDFFooter TEXT, PDFDesc TEXT,
+  PDFTemplate TEXT, PDFShowPages BOOLEAN, IsCondition INT, EmailFormat INT, OptionalConfig1 TEXT,
+  OptionalConfig2 TEXT, OptionalConfig3 TEXT, OptionalConfig4 TEXT,
+  PRIMARY KEY (DynamicEventID)
+);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_AddDynamicEvent(
+  p_DynamicEventID CHAR(36), p_EventName TEXT, p_EventType TEXT, p_DynamicQuestionID CHAR(36),
+  p_DynamicResponse TEXT, p_DNNRole INT, p_DynamicRedirection TEXT, p_DynamicSQL TEXT,
+  p_DynamicEmailMessage TEXT, p_DynamicEmailFrom TEXT, p_DynamicEmailTo TEXT,
+  p_DynamicEmailSubject TEXT, p_ModuleID INT, p_PortalID INT, p_InActive INT,
+  p_FireEventParameter INT, p_DynamicEmailCC TEXT, p_DynamicEmailBCC TEXT,
+  p_DynamicEmailPriority TEXT, p_FileAttachment TEXT, p_SortOrder INT, p_DynamicEmailFromName TEXT,
+  p_DynamicEmailEncoding TEXT, p_DynamicSQLConnection TEXT, p_RoleEventType INT,
+  p_RoleSetExpiryDate TEXT, p_PDFHeader TEXT, p_PDFFooter TEXT, p_PDFDesc TEXT, p_PDFTemplate TEXT,
+  p_PDFShowPages BOOLEAN, p_IsCondition INT, p_EmailFormat INT, p_OptionalConfig1 TEXT,
+  p_OptionalConfig2 TEXT, p_OptionalConfig3 TEXT, p_OptionalConfig4 TEXT)
+INSERT INTO {databaseOwner}{objectQualifier}DynamicForms_Event VALUES (
+  p_DynamicEventID, p_EventName, p_EventType, p_DynamicQuestionID, p_DynamicResponse, p_DNNRole,
+  p_DynamicRedirection, p_DynamicSQL, p_DynamicEmailMessage, p_DynamicEmailFrom, p_DynamicEmailTo,
+  p_DynamicEmailSubject, p_ModuleID, p_PortalID, p_InActive, p_FireEventParameter,
+  p_DynamicEmailCC, p_DynamicEmailBCC, p_DynamicEmailPriority, p_FileAttachment, p_SortOrder,
+  p_DynamicEmailFromName, p_DynamicEmailEncoding, p_DynamicSQLConnection, p_RoleEventType,
+  p_RoleSetExpiryDate, p_PDFHeader, p_PDFFooter, p_PDFDesc, p_PDFTemplate, p_PDFShowPages,
+  p_IsCondition, p_EmailFormat, p_OptionalConfig1, p_OptionalConfig2, p_OptionalConfig3,
+  p_OptionalConfig4);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_UpdateDynamicEvent(
+  p_DynamicEventID CHAR(36), p_EventName TEXT, p_EventType TEXT, p_DynamicQuestionID CHAR(36),
+  p_DynamicResponse TEXT, p_DNNRole INT, p_DynamicRedirection TEXT, p_DynamicSQL TEXT,
+  p_DynamicEmailMessage TEXT, p_DynamicEmailFrom TEXT, p_DynamicEmailTo TEXT,
+  p_DynamicEmailSubject TEXT, p_ModuleID INT, p_PortalID INT, p_InActive INT,
+  p_FireEventParameter INT, p_DynamicEmailCC TEXT, p_DynamicEmailBCC TEXT,
+  p_DynamicEmailPriority TEXT, p_FileAttachment TEXT, p_SortOrder INT, p_DynamicEmailFromName TEXT,
+  p_DynamicEmailEncoding TEXT, p_DynamicSQLConnection TEXT, p_RoleEventType INT,
+  p_RoleSetExpiryDate TEXT, p_PDFHeader TEXT, p_PDFFooter TEXT, p_PDFDesc TEXT, p_PDFTemplate TEXT,
+  p_PDFShowPages BOOLEAN, p_IsCondition INT, p_EmailFormat INT, p_OptionalConfig1 TEXT,
+  p_OptionalConfig2 TEXT, p_OptionalConfig3 TEXT, p_OptionalConfig4 TEXT)
+UPDATE {databaseOwner}{objectQualifier}DynamicForms_Event SET
+  EventName = p_EventName, EventType = p_EventType, DynamicQuestionID = p_DynamicQuestionID,
+  DynamicResponse = p_DynamicResponse, DNNRole = p_DNNRole,
+  DynamicRedirection = p_DynamicRedirection, DynamicSQL = p_DynamicSQL,
+  DynamicEmailMessage = p_DynamicEmailMessage, DynamicEmailFrom = p_DynamicEmailFrom,
+  DynamicEmailTo = p_DynamicEmailTo, DynamicEmailSubject = p_DynamicEmailSubject,
+  ModuleID = p_ModuleID, PortalID = p_PortalID, InActive = p_InActive,
+  FireEventParameter = p_FireEventParameter, DynamicEmailCC = p_DynamicEmailCC,
+  DynamicEmailBCC = p_DynamicEmailBCC, DynamicEmailPriority = p_DynamicEmailPriority,
+  FileAttachment = p_FileAttachment, SortOrder = p_SortOrder,
+  DynamicEmailFromName = p_DynamicEmailFromName, DynamicEmailEncoding = p_DynamicEmailEncoding,
+  DynamicSQLConnection = p_DynamicSQLConnection, RoleEventType = p_RoleEventType,
+  RoleSetExpiryDate = p_RoleSetExpiryDate, PDFHeader = p_PDFHeader, PDFFooter = p_PDFFooter,
+  PDFDesc = p_PDFDesc, PDFTemplate = p_PDFTemplate, PDFShowPages = p_PDFShowPages,
+  IsCondition = p_IsCondition, EmailFormat = p_EmailFormat, OptionalConfig1 = p_OptionalConfig1,
+  OptionalConfig2 = p_OptionalConfig2, OptionalConfig3 = p_OptionalConfig3,
+  OptionalConfig4 = p_OptionalConfig4
+WHERE DynamicEventID = p_DynamicEventID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicEvent(p_DynamicEventID CHAR(36))
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_Event WHERE DynamicEventID = p_DynamicEventID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicEventsByModuleID(p_ModuleID INT)
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_Event WHERE ModuleID = p_ModuleID AND InActive = 0 ORDER BY SortOrder;
+
+-- Payment statuses of an event: whether the event runs for a payment status.
+CREATE TABLE {databaseOwner}{objectQualifier}DynamicForms_EventPaymentStatus (
+  EventPaymentStatusID CHAR(36), DynamicEventID CHAR(36), PaymentStatus TEXT, ExecuteEvent INT, ModuleID INT,
+  PRIMARY KEY (EventPaymentStatusID)
+);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_AddDynamicEventPaymentStatus(p_EventPaymentStatusID CHAR(36), p_DynamicEventID CHAR(36),
+  p_PaymentStatus TEXT, p_ExecuteEvent INT, p_ModuleID INT)
+INSERT INTO {databaseOwner}{objectQualifier}DynamicForms_EventPaymentStatus
+VALUES (p_EventPaymentStatusID, p_DynamicEventID, p_PaymentStatus, p_ExecuteEvent, p_ModuleID);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_UpdateDynamicEventPaymentStatus(p_EventPaymentStatusID CHAR(36), p_DynamicEventID CHAR(36),
+  p_PaymentStatus TEXT, p_ExecuteEvent INT, p_ModuleID INT)
+UPDATE {databaseOwner}{objectQualifier}DynamicForms_EventPaymentStatus SET DynamicEventID = p_DynamicEventID, PaymentStatus = p_PaymentStatus,
+  ExecuteEvent = p_ExecuteEvent, ModuleID = p_ModuleID
+WHERE EventPaymentStatusID = p_EventPaymentStatusID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicEventPaymentStatus(p_DynamicEventID CHAR(36), p_Status TEXT)
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_EventPaymentStatus WHERE DynamicEventID = p_DynamicEventID AND PaymentStatus = p_Status;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetAllDynamicEventPaymentStatusByEventID(p_DynamicEventID CHAR(36))
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_EventPaymentStatus WHERE DynamicEventID = p_DynamicEventID;
+
+-- Question events: when the postback question takes PostBackValue, the affected question changes.
+CREATE TABLE {databaseOwner}{objectQualifier}DynamicForms_QuestionEvent (
+  DynamicQuestionEventID CHAR(36), EventName TEXT, DynamicPostbackQuestionID CHAR(36),
+  DynamicAffectedQuestionID CHAR(36), PostBackValue TEXT, AffectedDefaultValue TEXT, QuestionEventType INT,
+  InActive INT, UseSQLDefault INT, IsDisabled INT,
+  PRIMARY KEY (DynamicQuestionEventID)
+);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_AddDynamicQuestionEvent(p_DynamicQuestionEventID CHAR(36), p_EventName TEXT,
+  p_DynamicPostbackQuestionID CHAR(36), p_DynamicAffectedQuestionID CHAR(36), p_QuestionEventType INT,
+  p_PostBackValue TEXT, p_AffectedDefaultValue TEXT, p_InActive INT, p_UseSQLDefault INT, p_IsDisabled INT)
+INSERT INTO {databaseOwner}{objectQualifier}DynamicForms_QuestionEvent VALUES (p_DynamicQuestionEventID, p_EventName, p_DynamicPostbackQuestionID,
+  p_DynamicAffectedQuestionID, p_PostBackValue, p_AffectedDefaultValue, p_QuestionEventType, p_InActive,
+  p_UseSQLDefault, p_IsDisabled);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_UpdateDynamicQuestionEvent(p_DynamicQuestionEventID CHAR(36), p_EventName TEXT,
+  p_DynamicPostbackQuestionID CHAR(36), p_DynamicAffectedQuestionID CHAR(36), p_PostBackValue TEXT,
+  p_AffectedDefaultValue TEXT, p_QuestionEventType INT, p_InActive INT, p_UseSQLDefault INT, p_IsDisabled INT)
+UPDATE {databaseOwner}{objectQualifier}DynamicForms_QuestionEvent SET EventName = p_EventName, DynamicPostbackQuestionID = p_DynamicPostbackQuestionID,
+  DynamicAffectedQuestionID = p_DynamicAffectedQuestionID, PostBackValue = p_PostBackValue,
+  AffectedDefaultValue = p_AffectedDefaultValue, QuestionEventType = p_QuestionEventType, InActive = p_InActive,
+  UseSQLDefault = p_UseSQLDefault, IsDisabled = p_IsDisabled
+WHERE DynamicQuestionEventID = p_DynamicQuestionEventID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicQuestionEventByPostbackQuestion(p_DynamicQuestionID CHAR(36))
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_QuestionEvent WHERE DynamicPostbackQuestionID = p_DynamicQuestionID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicQuestionEventByAffectedQuestion(p_DynamicQuestionID CHAR(36))
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_QuestionEvent WHERE DynamicAffectedQuestionID = p_DynamicQuestionID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicQuestionEventsByModule(p_ModuleID INT)
+SELECT e.* FROM {databaseOwner}{objectQualifier}DynamicForms_QuestionEvent e JOIN {databaseOwner}{objectQualifier}DynamicForms_Question q ON q.DynamicQuestionID = e.DynamicPostbackQuestionID
+WHERE q.ModuleID = p_ModuleID AND e.InActive = 0;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicQuestionEventsAffectedByModule(p_ModuleID INT)
+SELECT e.* FROM {databaseOwner}{objectQualifier}DynamicForms_QuestionEvent e JOIN {databaseOwner}{objectQualifier}DynamicForms_Question q ON q.DynamicQuestionID = e.DynamicAffectedQuestionID
+WHERE q.ModuleID = p_ModuleID AND e.InActive = 0;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicQuestionEventsByModuleAndType(p_ModuleID INT, p_QuestionEventType INT)
+SELECT e.* FROM {databaseOwner}{objectQualifier}DynamicForms_QuestionEvent e JOIN {databaseOwner}{objectQualifier}DynamicForms_Question q ON q.DynamicQuestionID = e.DynamicPostbackQuestionID
+WHERE q.ModuleID = p_ModuleID AND e.InActive = 0 AND e.QuestionEventType = p_QuestionEventType;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicQuestionEventByID(p_DynamicQuestionEventID CHAR(36))
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_QuestionEvent WHERE DynamicQuestionEventID = p_DynamicQuestionEventID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicQuestionsAffectedByDefaultValueEvents(p_ModuleID INT)
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_Question WHERE ModuleID = p_ModuleID AND DynamicQuestionID IN (
+  SELECT DynamicAffectedQuestionID FROM {databaseOwner}{objectQualifier}DynamicForms_QuestionEvent WHERE InActive = 0 AND AffectedDefaultValue <> '');
+
+-- The questions that a question event hides.
+CREATE TABLE {databaseOwner}{objectQualifier}DynamicForms_QuestionEventHiddenField (DynamicQuestionEventID CHAR(36), DynamicQuestionID CHAR(36));
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_AddDynamicQuestionEventHiddenField(p_DynamicQuestionEventID CHAR(36), p_DynamicQuestionID CHAR(36))
+INSERT INTO {databaseOwner}{objectQualifier}DynamicForms_QuestionEventHiddenField VALUES (p_DynamicQuestionEventID, p_DynamicQuestionID);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_DeleteDynamicQuestionHiddenFieldsByEventID(p_DynamicQuestionEventID CHAR(36))
+DELETE FROM {databaseOwner}{objectQualifier}DynamicForms_QuestionEventHiddenField WHERE DynamicQuestionEventID = p_DynamicQuestionEventID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicQuestionHiddenFieldsByEventID(p_DynamicQuestionEventID CHAR(36))
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_QuestionEventHiddenField WHERE DynamicQuestionEventID = p_DynamicQuestionEventID;
+
+-- The recycle bin: a module's inactive questions, question events and events.
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicQuestionsByModuleIDInRecycleBin(p_ModuleID INT)
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_Question WHERE ModuleID = p_ModuleID AND Inactive <> 0 ORDER BY SortOrder;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicQuestionEventsByModuleIDInRecycleBin(p_ModuleID INT)
+SELECT e.* FROM {databaseOwner}{objectQualifier}DynamicForms_QuestionEvent e JOIN {databaseOwner}{objectQualifier}DynamicForms_Question q ON q.DynamicQuestionID = e.DynamicPostbackQuestionID
+WHERE q.ModuleID = p_ModuleID AND e.InActive <> 0;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicEventsByModuleIDInRecycleBin(p_ModuleID INT)
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_Event WHERE ModuleID = p_ModuleID AND InActive <> 0 ORDER BY SortOrder;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetReycleBinDynamicQuestion(p_DynamicQuestionID CHAR(36))
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_Question WHERE DynamicQuestionID = p_DynamicQuestionID AND Inactive <> 0;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetRecycleBinDynamicQuestionEvent(p_DynamicQuestionEventID CHAR(36))
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_QuestionEvent WHERE DynamicQuestionEventID = p_DynamicQuestionEventID AND InActive <> 0;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetRecycleBinDynamicEvent(p_DynamicEventID CHAR(36))
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_Event WHERE DynamicEventID = p_DynamicEventID AND InActive <> 0;
+
+DELIMITER //
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_EmptyRecycleBin(p_ModuleID INT)
+BEGIN
+  DELETE e FROM {databaseOwner}{objectQualifier}DynamicForms_QuestionEvent e JOIN {databaseOwner}{objectQualifier}DynamicForms_Question q ON q.DynamicQuestionID = e.DynamicPostbackQuestionID
+  WHERE q.ModuleID = p_ModuleID AND e.InActive <> 0;
+  DELETE FROM {databaseOwner}{objectQualifier}DynamicForms_Question WHERE ModuleID = p_ModuleID AND Inactive <> 0;
+  DELETE FROM {databaseOwner}{objectQualifier}DynamicForms_Event WHERE ModuleID = p_ModuleID AND InActive <> 0;
+END //
+DELIMITER ;
