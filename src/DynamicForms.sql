@@ -492,3 +492,155 @@ BEGIN
   DELETE FROM {databaseOwner}{objectQualifier}DynamicForms_Event WHERE ModuleID = p_ModuleID AND InActive <> 0;
 END //
 DELIMITER ;
+
+-- Opt-in e-mails: a portal's categories, which its administrator enters, the people who opt in,
+-- and each person's choice per category.
+CREATE TABLE {databaseOwner}{objectQualifier}DynamicForms_OptInCategory (
+  OptInCategoryID CHAR(36), PortalID INT, CategoryName TEXT,
+  PRIMARY KEY (OptInCategoryID)
+);
+
+CREATE TABLE {databaseOwner}{objectQualifier}DynamicForms_OptInEmail (
+  OptInEmailID CHAR(36), FirstName TEXT, LastName TEXT, EmailAddress TEXT, IsVerified INT,
+  PortalID INT,
+  PRIMARY KEY (OptInEmailID)
+);
+
+CREATE TABLE {databaseOwner}{objectQualifier}DynamicForms_OptInCategoryEmail (
+  OptInEmailCategoryID CHAR(36), OptInCategoryID CHAR(36), OptIn INT, OptInEmailID CHAR(36),
+  PRIMARY KEY (OptInEmailCategoryID)
+);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetOptInCategoriesByPortal(p_PortalID INT)
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_OptInCategory WHERE PortalID = p_PortalID ORDER BY CategoryName;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetOptInEmailByEmailAddress(p_EmailAddress TEXT, p_PortalID INT)
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_OptInEmail WHERE EmailAddress = p_EmailAddress AND PortalID = p_PortalID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetOptInEmailByID(p_OptInEmailID CHAR(36))
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_OptInEmail WHERE OptInEmailID = p_OptInEmailID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_UpdateOptInCategoryEmail(
+  p_OptInEmailCategoryID CHAR(36), p_OptInCategoryID CHAR(36), p_OptIn INT, p_OptInEmailID CHAR(36))
+UPDATE {databaseOwner}{objectQualifier}DynamicForms_OptInCategoryEmail SET
+  OptInCategoryID = p_OptInCategoryID, OptIn = p_OptIn, OptInEmailID = p_OptInEmailID
+WHERE OptInEmailCategoryID = p_OptInEmailCategoryID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetOptInCategoriesByEmail(p_EmailAddress TEXT, p_PortalID INT)
+SELECT c.*, ce.OptIn FROM {databaseOwner}{objectQualifier}DynamicForms_OptInCategory c LEFT JOIN ({databaseOwner}{objectQualifier}DynamicForms_OptInCategoryEmail ce
+  JOIN {databaseOwner}{objectQualifier}DynamicForms_OptInEmail e ON e.OptInEmailID = ce.OptInEmailID AND e.EmailAddress = p_EmailAddress AND e.PortalID = p_PortalID)
+  ON ce.OptInCategoryID = c.OptInCategoryID
+WHERE c.PortalID = p_PortalID ORDER BY c.CategoryName;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetOptInCategoryEmail(p_EmailAddress TEXT, p_PortalID INT, p_OptInCategoryID CHAR(36))
+SELECT ce.* FROM {databaseOwner}{objectQualifier}DynamicForms_OptInCategoryEmail ce JOIN {databaseOwner}{objectQualifier}DynamicForms_OptInEmail e ON e.OptInEmailID = ce.OptInEmailID
+WHERE e.EmailAddress = p_EmailAddress AND e.PortalID = p_PortalID AND ce.OptInCategoryID = p_OptInCategoryID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetOptInCategoriesByOptInID(p_OptInEmailID CHAR(36))
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_OptInCategoryEmail JOIN {databaseOwner}{objectQualifier}DynamicForms_OptInCategory USING (OptInCategoryID)
+WHERE OptInEmailID = p_OptInEmailID ORDER BY CategoryName;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_UpdateOptInEmail(
+  p_OptInEmailID CHAR(36), p_FirstName TEXT, p_LastName TEXT, p_EmailAddress TEXT,
+  p_IsVerified INT, p_PortalID INT)
+UPDATE {databaseOwner}{objectQualifier}DynamicForms_OptInEmail SET
+  FirstName = p_FirstName, LastName = p_LastName, EmailAddress = p_EmailAddress,
+  IsVerified = p_IsVerified, PortalID = p_PortalID
+WHERE OptInEmailID = p_OptInEmailID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_AddOptInCategoryEmail(p_OptInCategoryID CHAR(36), p_OptIn INT, p_OptInEmailID CHAR(36))
+INSERT INTO {databaseOwner}{objectQualifier}DynamicForms_OptInCategoryEmail VALUES (UUID(), p_OptInCategoryID, p_OptIn, p_OptInEmailID);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_AddOptInEmail(
+  p_FirstName TEXT, p_LastName TEXT, p_EmailAddress TEXT, p_IsVerified INT, p_PortalID INT)
+INSERT INTO {databaseOwner}{objectQualifier}DynamicForms_OptInEmail VALUES (UUID(),
+  p_FirstName, p_LastName, p_EmailAddress, p_IsVerified, p_PortalID);
+
+-- Localization: a form's texts and a question's texts per language.
+CREATE TABLE {databaseOwner}{objectQualifier}DynamicForms_FormLocal (
+  DynamicFormsLocalizationID CHAR(36), LocalizationLanguage TEXT, ContinueText TEXT,
+  FormHeader TEXT, FormFooter TEXT, DisplayAfterMessage TEXT, DisplayAfterMessageSaveForLater TEXT,
+  UseSubmitButton INT, SubmitText TEXT, SubmitImage TEXT, ModuleID INT,
+  PRIMARY KEY (DynamicFormsLocalizationID)
+);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_AddFormLocal(
+  p_LocalizationLanguage TEXT, p_ContinueText TEXT, p_FormHeader TEXT, p_FormFooter TEXT,
+  p_DisplayAfterMessage TEXT, p_DisplayAfterMessageSaveForLater TEXT, p_UseSubmitButton INT,
+  p_SubmitText TEXT, p_SubmitImage TEXT, p_ModuleID INT)
+INSERT INTO {databaseOwner}{objectQualifier}DynamicForms_FormLocal VALUES (UUID(),
+  p_LocalizationLanguage, p_ContinueText, p_FormHeader, p_FormFooter, p_DisplayAfterMessage,
+  p_DisplayAfterMessageSaveForLater, p_UseSubmitButton, p_SubmitText, p_SubmitImage, p_ModuleID);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_UpdateFormLocal(
+  p_DynamicFormsLocalizationID CHAR(36), p_LocalizationLanguage TEXT, p_ContinueText TEXT,
+  p_FormHeader TEXT, p_FormFooter TEXT, p_DisplayAfterMessage TEXT,
+  p_DisplayAfterMessageSaveForLater TEXT, p_UseSubmitButton INT, p_SubmitText TEXT,
+  p_SubmitImage TEXT, p_ModuleID INT)
+UPDATE {databaseOwner}{objectQualifier}DynamicForms_FormLocal SET
+  LocalizationLanguage = p_LocalizationLanguage, ContinueText = p_ContinueText,
+  FormHeader = p_FormHeader, FormFooter = p_FormFooter,
+  DisplayAfterMessage = p_DisplayAfterMessage,
+  DisplayAfterMessageSaveForLater = p_DisplayAfterMessageSaveForLater,
+  UseSubmitButton = p_UseSubmitButton, SubmitText = p_SubmitText, SubmitImage = p_SubmitImage,
+  ModuleID = p_ModuleID
+WHERE DynamicFormsLocalizationID = p_DynamicFormsLocalizationID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetFormLocal(p_Language TEXT, p_ModuleID INT)
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_FormLocal WHERE LocalizationLanguage = p_Language AND ModuleID = p_ModuleID;
+
+CREATE TABLE {databaseOwner}{objectQualifier}DynamicForms_QuestionLocal (
+  QuestionLocalID CHAR(36), DynamicQuestionID CHAR(36), LocalLanguage TEXT, FieldLabel TEXT,
+  HelpText TEXT, ExampleText TEXT, RequiredFieldText TEXT, RequiredvalidationText TEXT,
+  RegularExpression TEXT, RegularExpressionText TEXT, QuestionHeader TEXT, QuestionFooter TEXT,
+  InActive INT,
+  PRIMARY KEY (QuestionLocalID)
+);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetQuestionLocal(p_Language TEXT, p_DynamicQuestionID CHAR(36))
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_QuestionLocal WHERE LocalLanguage = p_Language AND DynamicQuestionID = p_DynamicQuestionID;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_AddQuestionLocal(
+  p_DynamicQuestionID CHAR(36), p_LocalLanguage TEXT, p_FieldLabel TEXT, p_HelpText TEXT,
+  p_ExampleText TEXT, p_RequiredFieldText TEXT, p_RequiredvalidationText TEXT,
+  p_RegularExpression TEXT, p_RegularExpressionText TEXT, p_QuestionHeader TEXT,
+  p_QuestionFooter TEXT, p_InActive INT)
+INSERT INTO {databaseOwner}{objectQualifier}DynamicForms_QuestionLocal VALUES (UUID(),
+  p_DynamicQuestionID, p_LocalLanguage, p_FieldLabel, p_HelpText, p_ExampleText,
+  p_RequiredFieldText, p_RequiredvalidationText, p_RegularExpression, p_RegularExpressionText,
+  p_QuestionHeader, p_QuestionFooter, p_InActive);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_UpdateQuestionLocal(
+  p_QuestionLocalID CHAR(36), p_DynamicQuestionID CHAR(36), p_LocalLanguage TEXT,
+  p_FieldLabel TEXT, p_HelpText TEXT, p_ExampleText TEXT, p_RequiredFieldText TEXT,
+  p_RequiredvalidationText TEXT, p_RegularExpression TEXT, p_RegularExpressionText TEXT,
+  p_QuestionHeader TEXT, p_QuestionFooter TEXT, p_InActive INT)
+UPDATE {databaseOwner}{objectQualifier}DynamicForms_QuestionLocal SET
+  DynamicQuestionID = p_DynamicQuestionID, LocalLanguage = p_LocalLanguage,
+  FieldLabel = p_FieldLabel, HelpText = p_HelpText, ExampleText = p_ExampleText,
+  RequiredFieldText = p_RequiredFieldText, RequiredvalidationText = p_RequiredvalidationText,
+  RegularExpression = p_RegularExpression, RegularExpressionText = p_RegularExpressionText,
+  QuestionHeader = p_QuestionHeader, QuestionFooter = p_QuestionFooter, InActive = p_InActive
+WHERE QuestionLocalID = p_QuestionLocalID;
+
+-- Extended settings: one row per module.
+CREATE TABLE {databaseOwner}{objectQualifier}DynamicForms_ExtendedSettings (
+  InitialJavaScript TEXT, FormHeader TEXT, FormFooter TEXT, FormDisplayAfter TEXT,
+  FormDisplayAfterSaveForLater TEXT, ModuleID INT,
+  PRIMARY KEY (ModuleID)
+);
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_AddUpdateDynamicExtendedSettings(p_InitialJavaScript TEXT, p_FormHeader TEXT,
+  p_FormFooter TEXT, p_FormDisplayAfter TEXT, p_FormDisplayAfterSaveForLater TEXT, p_ModuleID INT)
+INSERT INTO {databaseOwner}{objectQualifier}DynamicForms_ExtendedSettings VALUES (p_InitialJavaScript, p_FormHeader, p_FormFooter, p_FormDisplayAfter,
+  p_FormDisplayAfterSaveForLater, p_ModuleID)
+ON DUPLICATE KEY UPDATE InitialJavaScript = p_InitialJavaScript, FormHeader = p_FormHeader,
+  FormFooter = p_FormFooter, FormDisplayAfter = p_FormDisplayAfter,
+  FormDisplayAfterSaveForLater = p_FormDisplayAfterSaveForLater;
+
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_GetDynamicExtendedSettings(p_ModuleID INT)
+SELECT * FROM {databaseOwner}{objectQualifier}DynamicForms_ExtendedSettings WHERE ModuleID = p_ModuleID;
+
+-- How many of the portal's users have the e-mail address.
+CREATE PROCEDURE {databaseOwner}{objectQualifier}DynamicForms_CheckEmailAddressCount(p_Email TEXT, p_PortalID INT)
+SELECT COUNT(*) FROM {databaseOwner}{objectQualifier}Users WHERE Email = p_Email AND PortalID = p_PortalID;
