@@ -11,7 +11,7 @@ Namespace DotNetNuke.Framework.Providers
         Public ReadOnly Property Providers As New Hashtable()
 
         Public Shared Function GetProviderConfiguration(ByVal strProvider As String) As ProviderConfiguration
-            Dim section As XElement = XDocument.Load(IO.Path.Combine(AppContext.BaseDirectory, "web.config")).Root.Element("dotnetnuke").Element(strProvider)
+            Dim section As XElement = WebConfig().Root.Element("dotnetnuke").Element(strProvider)
             Dim configuration As New ProviderConfiguration With {.DefaultProvider = section.@defaultProvider}
             For Each element As XElement In section.Element("providers").Elements("add")
                 Dim objProvider As New Provider()
@@ -24,6 +24,15 @@ Namespace DotNetNuke.Framework.Providers
         End Function
 
     End Class
+
+    Friend Module WebConfigFile
+
+        ''' <summary>The web.config beside the running program.</summary>
+        Friend Function WebConfig() As XDocument
+            Return XDocument.Load(IO.Path.Combine(AppContext.BaseDirectory, "web.config"))
+        End Function
+
+    End Module
 
     Public Class Provider
 
@@ -39,8 +48,7 @@ Namespace DotNetNuke.Common.Utilities
 
         ''' <summary>The portal's connection string, SiteSqlServer under connectionStrings.</summary>
         Public Shared Function GetConnectionString() As String
-            Dim web As XDocument = XDocument.Load(IO.Path.Combine(AppContext.BaseDirectory, "web.config"))
-            Return web.Root.Element("connectionStrings").Elements("add").First(Function(e) e.@name = "SiteSqlServer").@connectionString
+            Return DotNetNuke.Framework.Providers.WebConfig().Root.Element("connectionStrings").Elements("add").First(Function(e) e.@name = "SiteSqlServer").@connectionString
         End Function
 
     End Class
